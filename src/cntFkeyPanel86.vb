@@ -24,6 +24,7 @@ Namespace Global.cntFkeyPanel86
         Private mpgbBar As New ProgressBar
 
         Public Sub New()
+            Me.AutoScaleMode = AutoScaleMode.None
             Me.Size = New Size(796, 92)
             With mlblMsg
                 .ForeColor = Color.Blue

@@ -451,6 +451,8 @@ Public Class mFrmSK5112
             ' Application.Run started in Main.
             .ShowDialog()
 
+            ' Mono does not close a disabled form, so the launcher is enabled before it closes.
+            Me.Enabled = True
             Me.Close()
 
         End With
