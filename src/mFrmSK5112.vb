@@ -283,6 +283,9 @@ Public Class mFrmSK5112
     Private Sub FrmSK5112_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Shown
         Dim mintCount As Integer            '   For文 カウンタ変数
 
+        ' Under Mono, Shown still runs after Load has closed the form, when FormClosed has already
+        ' set gFrmプリント範囲 to Nothing.
+        If gFrmプリント範囲 Is Nothing Then Exit Sub
         'ワーク初期化
         With gFrmプリント範囲
             'イベント属性定義
@@ -559,6 +562,8 @@ Public Class mFrmSK5112
                 ' This Close covers a failure inside Deserialize, before the reader was closed.
                 ' Closing an already closed reader again does nothing.
                 myXmlReader.Close()
+                ' Mono does not close a disabled form.
+                Me.Enabled = True
                 Me.Close()
 
             End Try

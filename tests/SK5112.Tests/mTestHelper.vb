@@ -1,6 +1,8 @@
 Imports System.Data.OracleClient
 Imports Frmプリント範囲
 
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
 '************************************************************************
 '   テスト共通
 '   プログラムをこのプロセスで起動し (mFrmSK5112 の Load と Shown をそのまま通す)、
@@ -22,7 +24,8 @@ Public Module mTestHelper
                 Dim strINI As String = IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "INI")
                 Dim psi As New ProcessStartInfo("ln", "-sfn " & strINI & " " & strLink) With {.UseShellExecute = False}
                 Process.Start(psi).WaitForExit()
-                mstr設定 = IO.File.ReadAllText(IO.Path.Combine(strINI, "初期設定.xml"))
+                ' 元の設定ファイル (src/INI) の内容
+                mstr設定 = IO.File.ReadAllText(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", "..", "src", "INI", "初期設定.xml"))
                 mblnLink = True
             End If
             Return strLink
@@ -140,6 +143,29 @@ Public Module mTestHelper
             End Sub
         tmr.Start()
     End Sub
+
+    ''' <summary>
+    ''' subAction の間に出たメッセージボックスの本文を順に返す (出たものはすぐ閉じる)。
+    ''' </summary>
+    Public Function fncメッセージ一覧(ByVal subAction As Action) As List(Of String)
+        Dim colMsg As New List(Of String)
+        Dim tmr As New Timer With {.Interval = 100}
+        AddHandler tmr.Tick,
+            Sub()
+                For Each frm As Form In Application.OpenForms.Cast(Of Form).ToList
+                    If frm.GetType.Name.Contains("MessageBox") AndAlso frm.Visible Then
+                        colMsg.Add(fncメッセージ(frm))
+                        frm.Close()
+                    End If
+                Next
+            End Sub
+        tmr.Start()
+        subAction()
+        Application.DoEvents()
+        tmr.Stop()
+        tmr.Dispose()
+        Return colMsg
+    End Function
 
     ''' <summary>
     ''' メッセージボックスの本文 (Mono の MessageBoxForm が持つ文)。
