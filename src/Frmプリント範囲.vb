@@ -238,7 +238,6 @@ Namespace Global.Frmプリント範囲
                 .NnsNextFocus = True
                 .TextAlign = HorizontalAlignment.Right
                 .TabStop = False
-                .Tag = intIndex
                 AddHandler .Enter, Sub() RaiseEvent Frmプリント範囲_TxtIn(intIndex)
                 AddHandler .GotFocus, Sub() RaiseEvent Frmプリント範囲_Got(intIndex)
                 AddHandler .Leave, Sub() sub項目Leave(intIndex)

@@ -154,7 +154,6 @@ Namespace DataDynamics.ActiveReports
 
         Friend Overrides Sub Draw(ByVal g As Graphics, ByVal sngScale As Single)
             g.DrawRectangle(Pens.Black, Left * sngScale, Top * sngScale, Width * sngScale, Height * sngScale)
-            Alignment = StringAlignment.Center
             MyBase.Draw(g, sngScale)
         End Sub
     End Class
@@ -183,12 +182,6 @@ Namespace DataDynamics.ActiveReports.Document
         Public Property PageWidth As Single
         Public Property PageHeight As Single
         Public ReadOnly Property Pages As New List(Of List(Of ARControl))
-        Public ReadOnly Property PrintedPages As Integer
-            Get
-                Return mintPrinted
-            End Get
-        End Property
-        Private mintPrinted As Integer
 
         Public Sub DrawPage(ByVal g As Graphics, ByVal intPage As Integer, ByVal sngScale As Single)
             For Each objControl As ARControl In Pages(intPage)
@@ -211,7 +204,6 @@ Namespace DataDynamics.ActiveReports.Document
                         e.Graphics.PageUnit = GraphicsUnit.Point
                         DrawPage(e.Graphics, intPage, 72)
                         intPage += 1
-                        mintPrinted += 1
                         e.HasMorePages = intPage < Pages.Count
                     End Sub
                 objPrint.Print()
