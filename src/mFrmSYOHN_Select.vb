@@ -290,14 +290,16 @@ Public Class mFrmSYOHN_Select
             dtbSYOHN.Load(drdMate, LoadOption.OverwriteChanges)
         Catch ex As Exception
 
-            ' On failure the SQL text is logged and False is returned; the caller then exits
-            ' without a message.
-            gobjCommDB.psbログ出力ERR(mstrPGMID, strSQL, Nothing)
+            ' On failure the SQL text and the error are logged, the user is told, and False is
+            ' returned; the caller then exits.
+            gobjCommDB.psbログ出力ERR(mstrPGMID, strSQL, ex)
+            MsgBox("商品マスタを読み込めませんでした。")
             FncSyohn_Get_Main = False
 
         End Try
 
-        drdMate.Close()
+        ' No reader exists when the first query of this dialog failed.
+        If drdMate IsNot Nothing Then drdMate.Close()
 
     End Function
     Private Sub subCboメーカーFT_Set()

@@ -57,6 +57,10 @@ Public Class J3_商品検索Test
                                   colMsg.AddRange(fncメッセージ一覧(Sub() sel.CntFP.cntFkey_Down_Chk(11)))
                                   sel.txtMAKER.Text = "202"
                                   sel.txtHINBAN.Text = "A-100"
+                                  ' この画面で初めての検索がデータベースの障害で失敗する
+                                  SK5112.mcnnMate.Close()
+                                  colMsg.AddRange(fncメッセージ一覧(Sub() sel.CntFP.cntFkey_Down_Chk(11)))
+                                  SK5112.mcnnMate.Open()
                                   colMsg.AddRange(fncメッセージ一覧(Sub() sel.CntFP.cntFkey_Down_Chk(11)))
                                   ' ブランドの欄を離れると名称、未登録なら空
                                   For Each strCD As String In {"202", "999"}
@@ -79,7 +83,8 @@ Public Class J3_商品検索Test
                               End Sub)
                   frm.CntFP.cntFkey_Down_Chk(11)
               End Sub)
-        Assert.Equal({"商品検索条件を確認してください。", "商品検索条件を確認してください。", "品番に対する商品は検出されませんでした。"}, colMsg)
+        Assert.Equal({"商品検索条件を確認してください。", "商品検索条件を確認してください。", "商品マスタを読み込めませんでした。",
+                      "品番に対する商品は検出されませんでした。"}, colMsg)
         Assert.Equal({"ブランドB", "", "202 ブランドB"}, strName)
         Assert.False(blnPick)
     End Sub
