@@ -333,8 +333,9 @@ Public Class mFrmSK5112
             .CntHP.mcntHP_NAME(7) = "担当者:"
             .CntHP.mcntHP_NAME(8) = Format(glngIni担当者, "####0")
 
-            ' The printer name fills header slot 11 only when the definition sets one.
-            If Len(mXml画面定義.Xmlプリンター.Trim) > 0 Then
+            ' The printer name fills header slot 11 only when the definition sets one; a file
+            ' of an earlier version has no printer element at all.
+            If Len(Trim(mXml画面定義.Xmlプリンター)) > 0 Then
                 .CntHP.mcntHP_NAME(11) = mXml画面定義.Xmlプリンター         'ADD 0410
             End If
             .CntHP.mcntHP_Disp()

@@ -31,10 +31,17 @@ Public Class J8J9_設定担当者Test
                   strOK = SK5112.gstrPrinterNm & "|" & frm.CntHP.mcntHP_NAME(11)
               End Sub)
         sub起動(Sub(frm) strNext = SK5112.gstrPrinterNm & "|" & frm.CntHP.mcntHP_NAME(11))
+        ' 以前の版の画面定義 (プリンターの要素なし) でも画面が開く
+        Dim strDef As String = IO.Path.Combine(gstrINI_Path, "SK5112_タグ簡易印刷.xml")
+        Dim encSJIS As Text.Encoding = Text.Encoding.GetEncoding("Shift_JIS")
+        IO.File.WriteAllText(strDef, IO.File.ReadAllText(strDef, encSJIS).Replace("<Xmlプリンター>PDF</Xmlプリンター>", ""), encSJIS)
+        Dim strOld As String = Nothing
+        sub起動(Sub(frm) strOld = SK5112.gstrPrinterNm & "|" & frm.CntHP.mcntHP_NAME(11))
         Assert.Contains("PDF", strPrinters)
         Assert.Equal("|", strCancel)
         Assert.Equal("PDF|PDF", strOK)
         Assert.Equal("PDF|PDF", strNext)
+        Assert.Equal("|", strOld)
     End Sub
 
     Private Sub sub担当者入力(ByVal frm As mFrmプリント範囲, ByVal strCD As String)
