@@ -1523,6 +1523,7 @@ Public Class mFrmSK5112
                 Case C_F設定
                     mFrmSK5112_設定 = New FrmSK5112_設定
                     mFrmSK5112_設定.ShowDialog()
+                    mFrmSK5112_設定.Dispose()
                     mFrmSK5112_設定 = Nothing
                     .CntFP.cntsubFP_Disp(1)
 
@@ -1543,6 +1544,7 @@ Public Class mFrmSK5112
                     ' (F6).
                     gintPrintType = 1
                     mFrmPrint.ShowDialog()
+                    mFrmPrint.Dispose()
                     mFrmPrint = Nothing
 
                 Case C_F即印刷
@@ -1561,6 +1563,7 @@ Public Class mFrmSK5112
                     gFrmプリント範囲.CntFP.Refresh()
 
                     mFrmPrint.ShowDialog()
+                    mFrmPrint.Dispose()
                     mFrmPrint = Nothing
 
                     'メッセージ消去
@@ -1597,6 +1600,7 @@ Public Class mFrmSK5112
                                 Call FmcSyohn_Get_Min()
                             End If
 
+                            Frm_SYOHN.Dispose()
                             Frm_SYOHN = Nothing
 
                         End If
