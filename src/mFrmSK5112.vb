@@ -1,8 +1,5 @@
 Imports System.Xml
 Imports System.Xml.Serialization
-Imports ActiveReports
-Imports ActiveReports.Export.Pdf
-Imports ActiveReports.Serialization
 Imports System.Data.OracleClient
 Imports Frmプリント範囲.mFrmプリント範囲
 
