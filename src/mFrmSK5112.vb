@@ -74,7 +74,7 @@ Public Class mFrmSK5112
     Private Const C_ヘッダー3 As Integer = 3
     Private Const C_ヘッダー4 As Integer = 4
     ''' <summary>
-    ''' 0 is both the title row index and the command value meaning "all".
+    ''' Row index of the title row.
     ''' </summary>
     Private Const C_基本 As Integer = 0
     Private Const C_バラ As Integer = 1
@@ -478,7 +478,7 @@ Public Class mFrmSK5112
                 ElseIf IsNumeric(gudtCommandData(1).mstrConnand) = False Then
                     '数字以外なら全て選択とみなす
                     .gudtラジオボックス項目Data(C_ラジオ2).mblnchkNm6_Chk = True
-                ElseIf CInt(gudtCommandData(1).mstrConnand) = C_基本 Then
+                ElseIf CInt(gudtCommandData(1).mstrConnand) = 0 Then
                     '数値０なら全て選択とみなす
                     .gudtラジオボックス項目Data(C_ラジオ2).mblnchkNm6_Chk = True
                 Else
@@ -1354,10 +1354,9 @@ Public Class mFrmSK5112
                 Dim intIndex As Integer = e
                 Select Case intIndex
 
-                    ' The value 17 in C_F設定 is also the field index the print form passes for the
-                    ' product box, so leaving that box runs the product lookup. Changing C_F設定
-                    ' moves this trigger as well.
-                    Case C_F設定        '商品From
+                    ' 17 is the From box of the 商品 row (2 × C_商品 − 1), so leaving the product
+                    ' box runs the product lookup.
+                    Case 17        '商品From
 
                         '商品ファイル読込
                         Call FmcSyohn_Get_Min()
@@ -1378,8 +1377,8 @@ Public Class mFrmSK5112
     Public Sub gFrmプリント範囲_Rbn1Chg(ByVal e As Integer)
 
         Select Case e
-            Case C_ラジオ1   '
-            Case C_ラジオ2   '
+            Case 1
+            Case 2
             Case 3
             Case 4
             Case 5
@@ -1628,9 +1627,7 @@ Public Class mFrmSK5112
             'エラー　チェックON
             If .mblnERR_On = True Then
                 With gobjCommDB
-                    ' Both message arguments are C_F設定's value (17), so the message shown moves
-                    ' with that constant.
-                    If .FncGET_MSG(C_F設定, C_F設定) = True Then
+                    If .FncGET_MSG(17, 17) = True Then
                         gFrmプリント範囲.CntFP.mcntFPstrMsg = .mstrMsg_1
                     End If
                 End With

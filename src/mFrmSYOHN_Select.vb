@@ -334,13 +334,12 @@ Public Class mFrmSYOHN_Select
 
             usewidth = usewidth + .Size.Width
 
-            ' The drop-down item count reuses C_レポート, which is 10.
             .SetBounds(txtMAKER.Left _
                     , .Top _
                     , usewidth _
                     , .Height)
             '-- ｻｲｽﾞ変更
-            .MaxDropDownItems = C_レポート             ' 表示項目数
+            .MaxDropDownItems = 10             ' 表示項目数
         End With
 
     End Sub
