@@ -1178,9 +1178,6 @@ Public Class mFrmSK5112
     '//////////////////////////////////////////////////////////////
     Public Sub gFrmプリント範囲_TxtIn(ByVal e As Integer)
 
-        Dim intI As Integer
-        intI = e
-
     End Sub
 
     ''' <summary>
@@ -1332,12 +1329,6 @@ Public Class mFrmSK5112
     '//////////////////////////////////////////////////////////////
     Public Sub gFrmプリント範囲_TxtChg(ByVal e As Integer)
 
-        With gFrmプリント範囲
-            Dim mintIndex As Integer = e
-
-
-        End With
-
     End Sub
 
     '//////////////////////////////////////////////////////////////
@@ -1351,8 +1342,7 @@ Public Class mFrmSK5112
 
             If .mblnChk_Cancel = False Then
                 '品コード入力チェック
-                Dim intIndex As Integer = e
-                Select Case intIndex
+                Select Case e
 
                     ' 17 is the From box of the 商品 row (2 × C_商品 − 1), so leaving the product
                     ' box runs the product lookup.

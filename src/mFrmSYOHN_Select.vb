@@ -397,7 +397,6 @@ Public Class mFrmSYOHN_Select
     End Sub
 
     Private Sub txtMaker_From_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtMAKER.LostFocus
-        Dim bytMAKER_ERR As Boolean
         Dim intMAKER As Integer
 
         ' An empty brand code sends focus back to the field.
@@ -410,10 +409,9 @@ Public Class mFrmSYOHN_Select
             ReDim gobjMaker.mudtMAKER(0)
             gobjMaker.mudtMAKER(0).mintKAISYA = gintIni会社
             gobjMaker.mudtMAKER(0).mintCD = intMAKER
-            bytMAKER_ERR = gobjMaker.fncメーカ_get
 
             ' A code with no master row clears the name instead of leaving the previous one.
-            If bytMAKER_ERR = True Then
+            If gobjMaker.fncメーカ_get = True Then
                 lblメーカー名F.Text = gobjMaker.mudtMAKER(0).mstrNM
             Else
                 lblメーカー名F.Text = Nothing
@@ -760,28 +758,19 @@ Public Class mFrmSYOHN_Select
     End Sub
 
     Private Sub dgvSYOHN_CellDoubleClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgvSYOHN.CellDoubleClick
-        Dim intRow As Integer
-        intRow = CInt(e.RowIndex)
-
         ' RowIndex -1 is a header click, which selects nothing.
-        If intRow < 0 Then Exit Sub
+        If e.RowIndex < 0 Then Exit Sub
 
         Call subOutData_Set()
 
     End Sub
 
     Private Sub dgvSYOHN_CellClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgvSYOHN.CellClick
-        Dim intRow As Integer
-        Dim intCol As Integer
-
-        intRow = CInt(e.RowIndex)
-        intCol = CInt(e.ColumnIndex)
-
-        If intRow < 0 Then Exit Sub
+        If e.RowIndex < 0 Then Exit Sub
 
         ' Column 6 is the button column Flag, the seventh in the designer's AddRange order;
         ' reordering the columns moves the button off this index.
-        If intCol = 6 Then
+        If e.ColumnIndex = 6 Then
             Call subOutData_Set()
         End If
 
