@@ -988,11 +988,11 @@ Public Class mFrmSK5112
     '//////////////////////
     '　　商品マスタ 内容取得(選択画面名表示)
     '//////////////////////
-    Private Function FmcSyohn_Get_Min() As Boolean
+    Private Function FncSyohn_Get_Min() As Boolean
 
         Dim IntTenpo As Integer
         Dim LngSyohn As Long
-        FmcSyohn_Get_Min = True                'ADD 2010/09/17
+        FncSyohn_Get_Min = True                'ADD 2010/09/17
 
         ' "= Nothing" also matches empty text, so a blank store or product box ends the lookup
         ' quietly.
@@ -1349,7 +1349,7 @@ Public Class mFrmSK5112
                     Case 17        '商品From
 
                         '商品ファイル読込
-                        Call FmcSyohn_Get_Min()
+                        Call FncSyohn_Get_Min()
 
                 End Select
             End If
@@ -1441,7 +1441,7 @@ Public Class mFrmSK5112
     '“＜＜＜＜＜ ｆ ｏ ｒｍ Ｅ ｖ ｅ ｎ ｔ Ｐ Ｒ Ｏ Ｃ ＞＞＞＞＞”
     Private Sub Sub画面初期化()
 
-        ' Clears all display boxes and sets the product code to "0", which FmcSyohn_Get_Min treats
+        ' Clears all display boxes and sets the product code to "0", which FncSyohn_Get_Min treats
         ' as no product.
         With gFrmプリント範囲
 
@@ -1583,7 +1583,7 @@ Public Class mFrmSK5112
                                 .txt商品From.Text = Format(Frm_SYOHN.mlngOutSYOHN, "0")
 
                                 'errは商品単位
-                                Call FmcSyohn_Get_Min()
+                                Call FncSyohn_Get_Min()
                             End If
 
                             Frm_SYOHN.Dispose()
