@@ -13,7 +13,7 @@ Public Class J1J7_起動終了Test
     Public Sub 起動で画面定義を作り_F1で閉じて担当者を保存する()
         Dim strDef As String = IO.Path.Combine(gstrINI_Path, "SK5112_タグ簡易印刷.xml")
         Dim strTitle As String = Nothing, strHeader() As String = Nothing
-        Dim blnKey(24) As Boolean, blnFocus As Boolean, pnt商品 As Point, blnレジ As Boolean
+        Dim blnKey(24) As Boolean, blnFocus As Boolean, pnt商品 As Point
         sub起動(Sub(frm)
                   strTitle = frm.Text
                   strHeader = CType(frm.CntHP.mcntHP_NAME.Clone, String())
